@@ -1,0 +1,93 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' A serial line from socat whose program end is PortName, with the device stand-in from stubs/ on
+''' its other end when asked for; both are ended by process id on Dispose.
+''' </summary>
+Class SerialLine
+    Implements IDisposable
+
+    Public Const PortName As String = "/dev/ttyUSB50"
+    Public ReadOnly ImagePath As String = Path.GetTempFileName()
+    Private ReadOnly started As New List(Of Process)
+
+    Sub New(withDevice As Boolean)
+        Dim deviceEnd = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        Start("socat", $"pty,raw,echo=0,link={PortName} pty,raw,echo=0,link={deviceEnd}")
+        Do Until File.Exists(PortName) AndAlso File.Exists(deviceEnd)
+            Threading.Thread.Sleep(50)
+        Loop
+        If withDevice Then Start("mono", $"""{Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Device.exe")}"" {deviceEnd} {ImagePath}")
+        Threading.Thread.Sleep(1000)
+    End Sub
+
+    Private Sub Start(program As String, arguments As String)
+        started.Add(Process.Start(New ProcessStartInfo(program, arguments) With {.UseShellExecute = False}))
+    End Sub
+
+    Sub Dispose() Implements IDisposable.Dispose
+        For Each p In Enumerable.Reverse(started)
+            p.Kill()
+            p.WaitForExit()
+        Next
+    End Sub
+End Class
+
+Module Helpers
+
+    ''' <summary>Form1 as My.Application creates it for the start, shown.</summary>
+    Function MainForm() As Bootloader.Form1
+        Dim app As New Bootloader.My.MyApplication()
+        Dim flags = BindingFlags.Instance Or BindingFlags.NonPublic
+        GetType(ApplicationServices.WindowsFormsApplicationBase).GetMethod("OnCreateMainForm", flags).Invoke(app, Nothing)
+        Dim form = CType(app.GetType().GetProperty("MainForm", flags).GetValue(app), Bootloader.Form1)
+        form.Show()
+        Return form
+    End Function
+
+    ''' <summary>
+    ''' Starts a timer that waits for the next modal form (a file dialog or a message box), hands it
+    ''' to answer and stops.
+    ''' </summary>
+    Sub Answer(answer As Action(Of Form))
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                If dialog Is Nothing Then Return
+                timer.Stop()
+                answer(dialog)
+            End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>Clicks Open File and picks fileName in the dialog, or cancels it for Nothing.</summary>
+    Sub OpenFile(form As Bootloader.Form1, fileName As String)
+        Answer(Sub(dialog)
+                   Dim controls = dialog.Controls.Cast(Of Control)()
+                   If fileName Is Nothing Then
+                       controls.OfType(Of Button)().First(Function(b) b.Text = "Cancel").PerformClick()
+                       Return
+                   End If
+                   controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
+                   controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+               End Sub)
+        form.Button1.PerformClick()
+    End Sub
+
+    ''' <summary>Waits for the next message box, records its text and closes it.</summary>
+    Function AnswerMessage() As Func(Of String)
+        Dim text As String = Nothing
+        Answer(Sub(box)
+                   text = box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box)
+                   box.Close()
+               End Sub)
+        Return Function() text
+    End Function
+
+    Function NewFile(content As String) As String
+        Dim fileName = Path.GetTempFileName() & ".upd"
+        File.WriteAllText(fileName, content)
+        Return fileName
+    End Function
+End Module
