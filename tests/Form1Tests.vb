@@ -29,9 +29,7 @@ Public Class Form1Tests
     <Fact>
     Sub ConnectTicksStepTwoAndEnablesSend()
         Using line As New SerialLine(True), form = MainForm()
-            OpenFile(form, NewFile("x"))
-            form.ComboPorts.Text = SerialLine.PortName
-            form.btnConnect.PerformClick()
+            Connect(form, "x")
             Assert.Equal("ü", form.Label6.Text)
             Assert.True(form.btnSend.Enabled)
             Assert.False(form.ComboPorts.Enabled OrElse form.btnConnect.Enabled)
@@ -55,9 +53,7 @@ Public Class Form1Tests
     Sub SendUploadsTheFileAndResetsAllSteps()
         Dim content = ":100000000C945C000C946E000C946E000C946E00CA" & vbCrLf & ":00000001FF" & vbCrLf
         Using line As New SerialLine(True), form = MainForm()
-            OpenFile(form, NewFile(content))
-            form.ComboPorts.Text = SerialLine.PortName
-            form.btnConnect.PerformClick()
+            Connect(form, content)
             Dim message = AnswerMessage()
             form.btnSend.PerformClick()
             Assert.Equal("Finished", message())
@@ -72,9 +68,7 @@ Public Class Form1Tests
     <Fact>
     Sub SendStopsAtAnEchoThatDiffers()
         Using line As New SerialLine(True), form = MainForm()
-            OpenFile(form, NewFile("AB" & ChrW(&HE4) & "CD"))
-            form.ComboPorts.Text = SerialLine.PortName
-            form.btnConnect.PerformClick()
+            Connect(form, "AB" & ChrW(&HE4) & "CD")
             Dim message = AnswerMessage()
             form.btnSend.PerformClick()
             Assert.Equal("Programmierfehler", message())

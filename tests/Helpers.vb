@@ -75,6 +75,13 @@ Module Helpers
         form.Button1.PerformClick()
     End Sub
 
+    ''' <summary>Opens a new file with content and connects to the serial line's port.</summary>
+    Sub Connect(form As Bootloader.Form1, content As String)
+        OpenFile(form, NewFile(content))
+        form.ComboPorts.Text = SerialLine.PortName
+        form.btnConnect.PerformClick()
+    End Sub
+
     ''' <summary>Waits for the next message box, records its text and closes it.</summary>
     Function AnswerMessage() As Func(Of String)
         Dim text As String = Nothing
@@ -86,7 +93,7 @@ Module Helpers
     End Function
 
     Function NewFile(content As String) As String
-        Dim fileName = Path.GetTempFileName() & ".upd"
+        Dim fileName = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".upd")
         File.WriteAllText(fileName, content)
         Return fileName
     End Function
