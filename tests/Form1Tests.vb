@@ -14,13 +14,13 @@ Public Class Form1Tests
     Sub OpenFileTicksStepOneAndCancelResetsAllSteps()
         Using form = MainForm()
             OpenFile(form, NewFile("x"))
-            Assert.Equal({"ü", "û", "û"}, {form.Label5.Text, form.Label6.Text, form.Label7.Text})
+            Assert.Equal({"ü", "û", "û"}, Steps(form))
             Assert.Equal(Drawing.Color.MediumSeaGreen, form.Label5.ForeColor)
             Assert.True(form.ComboPorts.Enabled AndAlso form.btnConnect.Enabled)
             Assert.False(form.btnSend.Enabled)
 
             OpenFile(form, Nothing)
-            Assert.Equal({"û", "û", "û"}, {form.Label5.Text, form.Label6.Text, form.Label7.Text})
+            Assert.Equal({"û", "û", "û"}, Steps(form))
             Assert.Equal(Drawing.Color.Crimson, form.Label5.ForeColor)
             Assert.False(form.ComboPorts.Enabled OrElse form.btnConnect.Enabled OrElse form.btnSend.Enabled)
         End Using
@@ -59,7 +59,7 @@ Public Class Form1Tests
             Assert.Equal("Finished", message())
             Assert.Equal(content, File.ReadAllText(line.ImagePath))
             Assert.Equal(content.Length, form.ProgressBar1.Maximum)
-            Assert.Equal({"û", "û", "û"}, {form.Label5.Text, form.Label6.Text, form.Label7.Text})
+            Assert.Equal({"û", "û", "û"}, Steps(form))
             Assert.False(form.ComboPorts.Enabled OrElse form.btnConnect.Enabled OrElse form.btnSend.Enabled)
             Assert.False(form.SerialPort1.IsOpen)
         End Using

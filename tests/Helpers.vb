@@ -17,8 +17,10 @@ Class SerialLine
         Do Until File.Exists(PortName) AndAlso File.Exists(deviceEnd)
             Threading.Thread.Sleep(50)
         Loop
-        If withDevice Then Start("mono", $"""{Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Device.exe")}"" {deviceEnd} {ImagePath}")
-        Threading.Thread.Sleep(1000)
+        If withDevice Then
+            Start("mono", $"""{Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Device.exe")}"" {deviceEnd} {ImagePath}")
+            Threading.Thread.Sleep(1000)
+        End If
     End Sub
 
     Private Sub Start(program As String, arguments As String)
@@ -90,6 +92,11 @@ Module Helpers
                    box.Close()
                End Sub)
         Return Function() text
+    End Function
+
+    ''' <summary>The texts of the three step labels, in order.</summary>
+    Function Steps(form As Bootloader.Form1) As String()
+        Return {form.Label5.Text, form.Label6.Text, form.Label7.Text}
     End Function
 
     Function NewFile(content As String) As String
