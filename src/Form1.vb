@@ -61,8 +61,8 @@ Public Class Form1
             ' ReadLine then stops at a carriage return, the same character written below to wake
             ' the prompt.
             SerialPort1.NewLine = vbCr
-            ' Keep sending CR until the character after a line is the ">" prompt; read timeouts
-            ' are ignored.
+            ' Keep sending CR until the character after a line is the ">" prompt; a device that
+            ' sends no character after the line ends the connect with the timeout's message.
             Do
                 SerialPort1.Write(vbCr)
                 Try
@@ -73,17 +73,20 @@ Public Class Form1
                 Try
                     temp = Chr(SerialPort1.ReadChar)
                 Catch
+                    Throw
                 End Try
 
                 'ein Prompt in der untersten Zeile
             Loop While temp <> ">"
 
             SerialPort1.WriteLine("ATBL") ' go into bootloader firmware mode
-            ' Characters before the "L" in the reply to ATBL are discarded.
+            ' Characters before the "L" in the reply to ATBL are discarded; no "L" within the read
+            ' timeout ends the connect with the timeout's message.
             Do 'BL-Prompt checken
                 Try
                     temp = Chr(SerialPort1.ReadChar)
                 Catch
+                    Throw
                 End Try
 
             Loop While temp <> "L"
@@ -165,7 +168,7 @@ Public Class Form1
         ausgabe = False
         btnSend.Enabled = False
 
-        fs = New FileStream(ofd.FileName, FileMode.Open)
+        fs = New FileStream(ofd.FileName, FileMode.Open, FileAccess.Read)
         sr = New BinaryReader(fs)
 
         sr.BaseStream.Position = 0
@@ -178,8 +181,8 @@ Public Class Form1
 
         ProgressBar1.Value = 1
 
-        ' -1 disables the timeout, so each echo read waits until the device answers.
-        SerialPort1.ReadTimeout = -1
+        ' An echo that does not come within a second times out and stops the upload.
+        SerialPort1.ReadTimeout = 1000
         Do While (sr.BaseStream.Position < sr.BaseStream.Length)
 
 
@@ -206,7 +209,14 @@ Public Class Form1
                 End If
                 ProgressBar1.PerformStep() 'ProgressBar einen Schritt nach oben setzen
                 Application.DoEvents()
-            Catch
+            Catch ex As Exception
+                ' A failed write or read (no echo, a lost port) stops the upload like a mismatch.
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
+                Me.Cursor = Cursors.Default
+                sr.Close()
+                SerialPort1.Close()
+
+                Exit Sub
             End Try
 
         Loop

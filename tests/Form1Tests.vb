@@ -50,13 +50,32 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Sub ConnectStopsWhenNoPromptOrNoBootloaderAnswers()
+        Using line As New SerialLine(False), form = MainForm()
+            ' First nothing answers; then only the prompt comes, and no "L" after "ATBL".
+            For Each reply In {"", vbCr & ">"}
+                File.WriteAllText(line.DeviceEnd, reply)
+                OpenFile(form, NewFile("x"))
+                form.ComboPorts.Text = SerialLine.PortName
+                Dim message = AnswerMessage()
+                form.btnConnect.PerformClick()
+                Assert.Equal(New TimeoutException().Message, message())
+                Assert.True(form.ComboPorts.Enabled AndAlso form.btnConnect.Enabled)
+                Assert.False(form.btnSend.Enabled)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Sub SendUploadsTheFileAndResetsAllSteps()
         Dim content = ":100000000C945C000C946E000C946E000C946E00CA" & vbCrLf & ":00000001FF" & vbCrLf
         Using line As New SerialLine(True), form = MainForm()
-            Connect(form, content)
-            Dim message = AnswerMessage()
-            form.btnSend.PerformClick()
-            Assert.Equal("Finished", message())
+            ' Another program has the file open for reading.
+            Using reader = File.OpenRead(Connect(form, content))
+                Dim message = AnswerMessage()
+                form.btnSend.PerformClick()
+                Assert.Equal("Finished", message())
+            End Using
             Assert.Equal(content, File.ReadAllText(line.ImagePath))
             Assert.Equal(content.Length, form.ProgressBar1.Maximum)
             Assert.Equal({"û", "û", "û"}, Steps(form))
@@ -73,6 +92,18 @@ Public Class Form1Tests
             form.btnSend.PerformClick()
             Assert.Equal("Programmierfehler", message())
             Assert.Equal("AB?", File.ReadAllText(line.ImagePath))
+            Assert.False(form.SerialPort1.IsOpen)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub SendStopsWhenNoEchoComes()
+        Using line As New SerialLine(True), form = MainForm()
+            Connect(form, "AB")
+            line.EndDevice()
+            Dim message = AnswerMessage()
+            form.btnSend.PerformClick()
+            Assert.Equal(New TimeoutException().Message, message())
             Assert.False(form.SerialPort1.IsOpen)
         End Using
     End Sub

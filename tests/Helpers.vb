@@ -9,16 +9,16 @@ Class SerialLine
 
     Public Const PortName As String = "/dev/ttyUSB50"
     Public ReadOnly ImagePath As String = Path.GetTempFileName()
+    Public ReadOnly DeviceEnd As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
     Private ReadOnly started As New List(Of Process)
 
     Sub New(withDevice As Boolean)
-        Dim deviceEnd = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
-        Start("socat", $"pty,raw,echo=0,link={PortName} pty,raw,echo=0,link={deviceEnd}")
-        Do Until File.Exists(PortName) AndAlso File.Exists(deviceEnd)
+        Start("socat", $"pty,raw,echo=0,link={PortName} pty,raw,echo=0,link={DeviceEnd}")
+        Do Until File.Exists(PortName) AndAlso File.Exists(DeviceEnd)
             Threading.Thread.Sleep(50)
         Loop
         If withDevice Then
-            Start("mono", $"""{Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Device.exe")}"" {deviceEnd} {ImagePath}")
+            Start("mono", $"""{Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Device.exe")}"" {DeviceEnd} {ImagePath}")
             Threading.Thread.Sleep(1000)
         End If
     End Sub
@@ -27,10 +27,15 @@ Class SerialLine
         started.Add(Process.Start(New ProcessStartInfo(program, arguments) With {.UseShellExecute = False}))
     End Sub
 
+    ''' <summary>Ends the device stand-in, so that nothing answers any more.</summary>
+    Sub EndDevice()
+        started(1).Kill()
+        started(1).WaitForExit()
+    End Sub
+
     Sub Dispose() Implements IDisposable.Dispose
         For Each p In Enumerable.Reverse(started)
-            p.Kill()
-            p.WaitForExit()
+            If Not p.HasExited Then p.Kill() : p.WaitForExit()
         Next
     End Sub
 End Class
@@ -77,12 +82,14 @@ Module Helpers
         form.Button1.PerformClick()
     End Sub
 
-    ''' <summary>Opens a new file with content and connects to the serial line's port.</summary>
-    Sub Connect(form As Bootloader.Form1, content As String)
-        OpenFile(form, NewFile(content))
+    ''' <summary>Opens a new file with content, connects to the serial line's port and returns the file's name.</summary>
+    Function Connect(form As Bootloader.Form1, content As String) As String
+        Dim fileName = NewFile(content)
+        OpenFile(form, fileName)
         form.ComboPorts.Text = SerialLine.PortName
         form.btnConnect.PerformClick()
-    End Sub
+        Return fileName
+    End Function
 
     ''' <summary>Waits for the next message box, records its text and closes it.</summary>
     Function AnswerMessage() As Func(Of String)
