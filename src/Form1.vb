@@ -70,11 +70,7 @@ Public Class Form1
                 Catch
                 End Try
 
-                Try
-                    temp = Chr(SerialPort1.ReadChar)
-                Catch
-                    Throw
-                End Try
+                temp = Chr(SerialPort1.ReadChar)
 
                 'ein Prompt in der untersten Zeile
             Loop While temp <> ">"
@@ -83,11 +79,7 @@ Public Class Form1
             ' Characters before the "L" in the reply to ATBL are discarded; no "L" within the read
             ' timeout ends the connect with the timeout's message.
             Do 'BL-Prompt checken
-                Try
-                    temp = Chr(SerialPort1.ReadChar)
-                Catch
-                    Throw
-                End Try
+                temp = Chr(SerialPort1.ReadChar)
 
             Loop While temp <> "L"
 
