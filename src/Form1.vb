@@ -138,8 +138,7 @@ Public Class Form1
         ' Controls may only be touched from the UI thread, so calls from DataReceived are run
         ' again there through Invoke.
         If Me.RichTextBox1.InvokeRequired Then
-            Dim x As New SetTextCallback(AddressOf ReceivedText)
-            Me.Invoke(x, New Object() {([text])})
+            Me.Invoke(New SetTextCallback(AddressOf ReceivedText), New Object() {[text]})
         End If
     End Sub
 
@@ -152,7 +151,6 @@ Public Class Form1
         Dim gelesen As Char
         Dim sr As BinaryReader
         Dim fs As FileStream
-        Dim z As String
 
         Me.Cursor = Cursors.WaitCursor
         'MAIN Program Loop-----------------------------------------------------
@@ -183,12 +181,9 @@ Public Class Form1
                 gelesen = sr.ReadChar
                 SerialPort1.Write(gelesen)
 
-                ' Each sent character is logged as hex plus a separator, e.g. "A" becomes "41|".
-                z = (Hex(Asc(gelesen)))
-                z = z + "|"
-
                 temp = Chr(SerialPort1.ReadChar)
-                RichTextBox1.AppendText(z)
+                ' Each sent character is logged as hex plus a separator, e.g. "A" becomes "41|".
+                RichTextBox1.AppendText(Hex(Asc(gelesen)) & "|")
                 ' The device must echo every character unchanged; any mismatch stops the upload
                 ' and closes both the file and the port.
                 If temp <> gelesen Then
