@@ -1,6 +1,5 @@
 Imports System.IO.Ports
 Imports System.IO
-Imports System.Runtime.InteropServices
 
 Public Class Form1
     Public Declare Function GetTickCount Lib "kernel32" () As Long
